@@ -88,7 +88,6 @@ Public Class TdsServer
                     End Select
                     Send(stream, CType(reply.BaseStream, MemoryStream).ToArray())
                 Loop
-            Catch ex As EndOfStreamException
             Catch ex As IOException
             End Try
         End Using
